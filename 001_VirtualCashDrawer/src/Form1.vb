@@ -48,7 +48,7 @@ Public Class Form1
         ' model stays empty, no Case matches, and no port I/O happens.
         StartUp()
         Dim keypulsewidth As Microsoft.Win32.RegistryKey
-        keypulsewidth = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("software\j2\cashdrawer")
+        keypulsewidth = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("software\NORVORA\CashDrawer")
         ' The registry value is in 50 ms units and the key is created if missing. The default of 1
         ' gives a 50 ms pulse, and 4 gives 200 ms.
         pulsewidth = keypulsewidth.GetValue("pulsewidth", 1) * 50
@@ -209,7 +209,7 @@ Public Class Form1
                 Dim procfound As Boolean = False
 
                 Dim keySepStatus As Microsoft.Win32.RegistryKey
-                keySepStatus = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\j2\cashdrawer")
+                keySepStatus = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\NORVORA\CashDrawer")
 
                 procs = Process.GetProcessesByName("j2 cash drawer test")
                 For Each proc In procs
@@ -288,7 +288,7 @@ Public Class Form1
     Public Sub StartUp()
         Try
             Dim keyModel As Microsoft.Win32.RegistryKey
-            keyModel = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\j2\model")
+            keyModel = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\NORVORA\Model")
             model = keyModel.GetValue("model", "")
             keyModel.Close()
         Catch

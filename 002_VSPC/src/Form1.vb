@@ -25,7 +25,7 @@ Public Class Form1
         Dim ReadRegKeySubKey3 As RegistryKey
         Try
             'Create or get an existing subkey
-            ReadRegKeySubKey3 = Registry.CurrentUser.CreateSubKey("software\j2\model")
+            ReadRegKeySubKey3 = Registry.CurrentUser.CreateSubKey("software\NORVORA\Model")
             'Read a value As a string
             Form1.model = ReadRegKeySubKey3.GetValue("model", "")
             'Close registry key
