@@ -26,7 +26,12 @@ Module DrawerTests
             start.EnvironmentVariables("PTYMODEM_LOG") = Folder & "/rts.log"
             command = Process.Start(start)
             ' The polls map the port file once the ports are open.
-            WaitUntil(Function() File.Exists(Folder & "/inpout32.ports"), "the drawer program's start")
+            Try
+                WaitUntil(Function() File.Exists(Folder & "/inpout32.ports"), "the drawer program's start")
+            Catch
+                Dispose()
+                Throw
+            End Try
         End Sub
 
         Sub Write(ByVal partner As String, ByVal ParamArray bytes As Byte())
@@ -50,7 +55,7 @@ Module DrawerTests
     End Class
 
     Friend Sub SetPort(ByVal portsFile As String, ByVal address As Integer, ByVal value As Byte)
-        Using ports As New FileStream(portsFile, FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
+        Using ports As New FileStream(portsFile, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite)
             ports.Seek(address, SeekOrigin.Begin)
             ports.WriteByte(value)
         End Using

@@ -20,7 +20,7 @@ Module Runner
         Dim passed As Integer, failed As Integer
         For Each group As Type In GetType(Runner).Assembly.GetTypes().Where(Function(t) t.Name.EndsWith("Tests")).OrderBy(Function(t) t.Name)
             For Each test As MethodInfo In group.GetMethods(BindingFlags.Public Or BindingFlags.Static Or BindingFlags.DeclaredOnly).OrderBy(Function(m) m.MetadataToken)
-                If args.Length > 0 AndAlso Not test.Name.Contains(args(0)) Then Continue For
+                If args.Length > 0 AndAlso Not (group.Name & "." & test.Name).Contains(args(0)) Then Continue For
                 Try
                     test.Invoke(Nothing, Nothing)
                     passed += 1

@@ -13,16 +13,20 @@ Module VploadTests
 
     Public Sub SaveItSharesTheReaderPortAndStartsBothPrograms()
         SaveIt(5, 6, 0, 0, 8, 8)
+        Dim helperStarted As Boolean = StopStarted("NORVORA Serial MSR-iButton.exe")
+        Dim drawerStarted As Boolean = StopStarted("NORVORA Virtual Cash Drawer.exe")
         Equal("Pair 5;102;0|Pair 6;103;0|Connector 105;0|Pair 8;104;0|Mapper 105;104", VspcTests.SavedDevices(), "devices")
-        Check(StopStarted("NORVORA Serial MSR-iButton.exe"), "the MSR-iButton helper started")
-        Check(StopStarted("NORVORA Virtual Cash Drawer.exe"), "the Virtual Cash Drawer started")
+        Check(helperStarted, "the MSR-iButton helper started")
+        Check(drawerStarted, "the Virtual Cash Drawer started")
     End Sub
 
     Public Sub SaveItPairsSeparateReaderPortsAndStartsNoDrawer()
         SaveIt(0, 0, 2, 0, 8, 9)
+        Dim helperStarted As Boolean = StopStarted("NORVORA Serial MSR-iButton.exe")
+        Dim drawerStarted As Boolean = StopStarted("NORVORA Virtual Cash Drawer.exe")
         Equal("Pair 2;100;0|Pair 8;104;0|Pair 9;105;0", VspcTests.SavedDevices(), "devices")
-        Check(StopStarted("NORVORA Serial MSR-iButton.exe"), "the MSR-iButton helper started")
-        Check(Not StopStarted("NORVORA Virtual Cash Drawer.exe"), "no Virtual Cash Drawer without a drawer port")
+        Check(helperStarted, "the MSR-iButton helper started")
+        Check(Not drawerStarted, "no Virtual Cash Drawer without a drawer port")
     End Sub
 
 End Module
