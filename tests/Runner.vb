@@ -97,7 +97,7 @@ Module Runner
         Return found
     End Function
 
-    ''' <summary>Stops the programs that a save started: true when each was running.</summary>
+    ''' <summary>Stops the program that a save started: true when it was running.</summary>
     Function StopStarted(ByVal program As String) As Boolean
         Dim ids As List(Of Integer) = ProcessesOf(program)
         For Each id As Integer In ids
