@@ -127,9 +127,10 @@ Public Class Form1
         Next
 
         ' A Mapper only exists when saveit joined MSR and iButton on one port, so the iButton
-        ' label shows the MSR port.
+        ' slot and label take the MSR port.
         If Form1.MapperFlag = True Then
             Form1.MapperFlag = False
+            Form1.vcom(6) = Form1.vcom(5)
             Form1.Label15.Text = Form1.Label14.Text
         End If
 

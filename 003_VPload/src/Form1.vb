@@ -103,6 +103,9 @@ Public Class Form1
                     Form1.vcom(6) = Val(Mid(Form1.vPorts(lastPort - 1), 4))
             End Select
         Next
+        ' A Mapper only exists when SaveIt joined MSR and iButton on one port, so slot 6 takes
+        ' slot 5's port and SaveIt rebuilds the connector, pair and mapper.
+        If Form1.MapperFlag Then Form1.vcom(6) = Form1.vcom(5)
 
 
         'Call within sub main()
