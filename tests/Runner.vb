@@ -97,9 +97,16 @@ Module Runner
         Return found
     End Function
 
-    ''' <summary>Stops the program that a save started: true when it was running.</summary>
+    ''' <summary>Stops the program that a save started, polling a few seconds for it to show, since a start
+    ''' returns before the program's exec: true when it showed, false when it never did.</summary>
     Function StopStarted(ByVal program As String) As Boolean
+        Dim deadline As Date = Now.AddSeconds(3)
         Dim ids As List(Of Integer) = ProcessesOf(program)
+        While ids.Count = 0 AndAlso Now < deadline
+            Application.DoEvents()
+            Thread.Sleep(50)
+            ids = ProcessesOf(program)
+        End While
         For Each id As Integer In ids
             Process.GetProcessById(id).Kill()
         Next
