@@ -46,13 +46,19 @@ Module Runner
     End Sub
 
     Sub WaitUntil(ByVal condition As Func(Of Boolean), ByVal what As String)
-        Dim deadline As Date = Now.AddSeconds(15)
+        If Not Poll(condition, 15) Then Throw New Exception("timed out waiting for " & what)
+    End Sub
+
+    ''' <summary>Polls the condition, keeping forms alive, until it holds (true) or the seconds pass (false).</summary>
+    Function Poll(ByVal condition As Func(Of Boolean), ByVal seconds As Integer) As Boolean
+        Dim deadline As Date = Now.AddSeconds(seconds)
         While Not condition()
-            If Now > deadline Then Throw New Exception("timed out waiting for " & what)
+            If Now > deadline Then Return False
             Application.DoEvents()
             Thread.Sleep(50)
         End While
-    End Sub
+        Return True
+    End Function
 
     Sub SetValue(ByVal key As String, ByVal name As String, ByVal value As Object)
         Dim opened As RegistryKey = Registry.CurrentUser.CreateSubKey(key)
@@ -100,13 +106,11 @@ Module Runner
     ''' <summary>Stops the program that a save started, polling a few seconds for it to show, since a start
     ''' returns before the program's exec: true when it showed, false when it never did.</summary>
     Function StopStarted(ByVal program As String) As Boolean
-        Dim deadline As Date = Now.AddSeconds(3)
-        Dim ids As List(Of Integer) = ProcessesOf(program)
-        While ids.Count = 0 AndAlso Now < deadline
-            Application.DoEvents()
-            Thread.Sleep(50)
-            ids = ProcessesOf(program)
-        End While
+        Dim ids As List(Of Integer) = Nothing
+        Poll(Function()
+                 ids = ProcessesOf(program)
+                 Return ids.Count > 0
+             End Function, 3)
         For Each id As Integer In ids
             Process.GetProcessById(id).Kill()
         Next
