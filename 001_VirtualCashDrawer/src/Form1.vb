@@ -98,7 +98,7 @@ Public Class Form1
             Else
                 If Asc(Mid(Incoming, j, 1)) = 7 Then
                     OpenDrawer1()
-                    TextBox1.Text = TextBox1.Text & "open drawer 1" & vbNewLine
+                    Me.BeginInvoke(Sub() TextBox1.Text = TextBox1.Text & "open drawer 1" & vbNewLine)
 
 
                 End If
