@@ -151,6 +151,7 @@ Public Class Form1
         Else
             Form1.CheckBox1.Checked = True
         End If
+        ReadRegKeySubKey2.Close()
 
         ' With the "startup" argument the saved settings are applied without showing the form.
         ' saveit ends the process with End.

@@ -30,11 +30,11 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
     Private p As Integer
     ''' <summary>
     ''' BBIType2, PIType4 and SIType1 are set only when the entry has that string. A missing string
-    ''' keeps whatever an earlier call stored, and Nothing on the first call.
+    ''' keeps whatever an earlier call stored, and "" on the first call.
     ''' </summary>
-    Public BBIType2 As String
-    Public PIType4 As String
-    Public SIType1 As String
+    Public BBIType2 As String = ""
+    Public PIType4 As String = ""
+    Public SIType1 As String = ""
     Private sn As Integer
     Public model As String
     ''' <summary>
@@ -259,13 +259,13 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
                 sn = smbiosdata(p + 25)
 
-                If sn <> 0 Then
+                If sn <> 0 And smbiosdata(p + 1) > 25 Then
                     data += "  SKU Number" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + 26)
 
-                If sn <> 0 = 6 Then
+                If sn <> 0 And smbiosdata(p + 1) > 26 Then
                     data += "  Family" + tabz(5) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
@@ -306,13 +306,13 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
                 sn = smbiosdata(p + 8)
 
-                If sn <> 0 Then
+                If sn <> 0 And smbiosdata(p + 1) > 8 Then
                     data += "  Asset Tag" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + 10)
 
-                If sn <> 0 Then
+                If sn <> 0 And smbiosdata(p + 1) > 10 Then
                     data += "  Location in Chassis" + tabz(3) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
                 If (smbiosdata(pointer) = 0 And smbiosdata(pointer + 1) = 0) Then
@@ -378,19 +378,19 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
                 sn = smbiosdata(p + &H20)
 
-                If sn <> 0 Then
+                If sn <> 0 And smbiosdata(p + 1) > &H20 Then
                     data += "  Serial Number" + tabz(4) + "String" & CType(sn, String) & " -" & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + &H21)
 
-                If sn <> 0 Then
+                If sn <> 0 And smbiosdata(p + 1) > &H21 Then
                     data += "  Asset Tag" + tabz(4) + "String" & CType(sn, String) & " -" & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + &H22)
 
-                If sn <> 0 Then
+                If sn <> 0 And smbiosdata(p + 1) > &H22 Then
                     data += "  Part Number" + tabz(4) + "String" & CType(sn, String) & " -" & """" & sarray(sn) & """" & vbNewLine
                 End If
                 If (smbiosdata(pointer) = 0 And smbiosdata(pointer + 1) = 0) Then
@@ -478,9 +478,10 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 GetRaw()
                 pointer = pointer + smbiosdata(pointer + 1)
 
+                GetSarray()
                 If smbiosdata(p + 5) = 1 Then
 
-                    data += "  Description String" + tabz(4) + "String1 - """ + GetString() & """" & vbNewLine
+                    data += "  Description String" + tabz(4) + "String1 - """ + sarray(1) & """" & vbNewLine
                 End If
 
                 If (smbiosdata(pointer) = 0 And smbiosdata(pointer + 1) = 0) Then
@@ -510,10 +511,10 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 GetRaw()
                 pointer = pointer + smbiosdata(pointer + 1)
 
-                If smbiosdata(p + 4) = 1 Then
+                For i = 1 To smbiosdata(p + 4)
 
-                    data += "  " + tabz(5) + "String1 - """ + GetString() & """" & vbNewLine
-                End If
+                    data += "  " + tabz(5) + "String" & i & " - """ & GetString() & """" & vbNewLine
+                Next
 
                 If (smbiosdata(pointer) = 0 And smbiosdata(pointer + 1) = 0) Then
                     pointer += 1
@@ -525,9 +526,11 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 GetRaw()
                 pointer = pointer + smbiosdata(pointer + 1)
 
-                If smbiosdata(p + 21) = 1 Then
+                GetSarray()
+                sn = smbiosdata(p + 21)
+                If sn <> 0 Then
 
-                    data += "  Current Language" + tabz(4) + "String1 - """ + GetString() & """" & vbNewLine
+                    data += "  Current Language" + tabz(4) + "String" & CType(sn, String) & " - """ + sarray(sn) & """" & vbNewLine
                 End If
                 If (smbiosdata(pointer) = 0 And smbiosdata(pointer + 1) = 0) Then
                     pointer += 1
@@ -943,7 +946,11 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
             Case 40
                 data += "[Additional Information] (Type 40)" & vbNewLine
                 GetRaw()
-                pointer = pointer + smbiosdata(pointer + 1) + 1
+                pointer = pointer + smbiosdata(pointer + 1)
+                GetSarray()
+                If (smbiosdata(pointer) = 0 And smbiosdata(pointer + 1) = 0) Then
+                    pointer += 1
+                End If
 
                 data += vbNewLine
             Case 41
