@@ -39,9 +39,6 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim err As Exception
-        Dim err102 As Exception
-
         Me.Visible = False
 
         ' Must run first because every hardware routine selects on model. If the key is missing,
@@ -64,7 +61,6 @@ Public Class Form1
             SerialPort102.Open()
             TextBox1.Text = TextBox1.Text & "com102 is open" & vbNewLine
         Catch ex As Exception
-            err102 = ex
 
         End Try
 
@@ -73,7 +69,6 @@ Public Class Form1
             SerialPort103.Open()
             TextBox1.Text = TextBox1.Text & "com103 is open" & vbNewLine
         Catch ex As Exception
-            err = ex
 
         End Try
 
