@@ -22,14 +22,14 @@ Public Class Form1
         End Try
 
 
-        Dim ReadRegKeySubKey3 As RegistryKey
+        Dim ModelRegKey As RegistryKey
         Try
             'Create or get an existing subkey
-            ReadRegKeySubKey3 = Registry.CurrentUser.CreateSubKey("software\NORVORA\Model")
+            ModelRegKey = Registry.CurrentUser.CreateSubKey("software\NORVORA\Model")
             'Read a value As a string
-            Form1.model = ReadRegKeySubKey3.GetValue("model", "")
+            Form1.model = ModelRegKey.GetValue("model", "")
             'Close registry key
-            ReadRegKeySubKey3.Close()
+            ModelRegKey.Close()
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
@@ -46,9 +46,9 @@ Public Class Form1
             Form1.keytext = Form1.Path & "vspe_api_32_key.txt"
         End If
 
-        Dim sr2 As StreamReader = New StreamReader(Form1.keytext)
-        Form1.activationkey = sr2.ReadLine
-        sr2.Close()
+        Dim objReader As StreamReader = New StreamReader(Form1.keytext)
+        Form1.activationkey = objReader.ReadLine
+        objReader.Close()
 
         ' Activation comes before initialize, and emulation is stopped before the saved
         ' configuration is loaded.
@@ -66,23 +66,21 @@ Public Class Form1
         End If
 
         Form1.vPorts.Clear()
-        Dim sType As String = ""
+        Dim sPort As String = ""
         Dim bIsInUse, Types As Integer
         For i As Integer = 0 To Form1.VSPE.vspe_getDevicesCount() - 1
             Form1.DeviceId = Form1.VSPE.vspe_getDeviceIdByIdx(i)
-            Form1.VSPE.vspe_getDeviceInfo(Form1.DeviceId, Form1.Name, sType, bIsInUse, Types)
+            Form1.VSPE.vspe_getDeviceInfo(Form1.DeviceId, Form1.Name, sPort, bIsInUse, Types)
             Select Case Form1.Name
                 Case "Pair"
-                    ' sType starts with the two port numbers as "a;b;..." and Mid is 1-based. For
-                    ' "5;102;0", IndexOf is 1, so Mid(sType, 1, 1) gives "COM5". The next line
+                    ' sPort starts with the two port numbers as "a;b;..." and Mid is 1-based. For
+                    ' "5;102;0", IndexOf is 1, so Mid(sPort, 1, 1) gives "COM5". The next line
                     ' reads 3 characters from position 3 and gives "COM102".
-                    Form1.vPorts.Add("COM" & Mid(sType, 1, sType.IndexOf(";")))
-                    Form1.vPorts.Add("COM" & Mid(sType, sType.IndexOf(";") + 2, sType.LastIndexOf(";") - sType.IndexOf(";") - 1))
+                    Form1.vPorts.Add("COM" & Mid(sPort, 1, sPort.IndexOf(";")))
+                    Form1.vPorts.Add("COM" & Mid(sPort, sPort.IndexOf(";") + 2, sPort.LastIndexOf(";") - sPort.IndexOf(";") - 1))
 
                 Case "Mapper"
                     Form1.MapperFlag = True
-                Case "Connector"
-                    Form1.Name = Form1.Name
             End Select
         Next i
 
@@ -144,14 +142,14 @@ Public Class Form1
         Form1.TextBox4.Text = Form1.readit("iButton Liftoff")
 
         'set separate status checkbox
-        Dim ReadRegKeySubKey2 As RegistryKey = Registry.CurrentUser.CreateSubKey("software\NORVORA\CashDrawer")
+        Dim CDRegKey As RegistryKey = Registry.CurrentUser.CreateSubKey("software\NORVORA\CashDrawer")
         ' Any stored value other than "no" checks the box.
-        If ReadRegKeySubKey2.GetValue("SeparateStatus", "no") = "no" Then
+        If CDRegKey.GetValue("SeparateStatus", "no") = "no" Then
             Form1.CheckBox1.Checked = False
         Else
             Form1.CheckBox1.Checked = True
         End If
-        ReadRegKeySubKey2.Close()
+        CDRegKey.Close()
 
         ' With the "startup" argument the saved settings are applied without showing the form.
         ' saveit ends the process with End.
@@ -190,8 +188,6 @@ Public Class Form1
 
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim text As String = ""
-
         If Me.WindowState = FormWindowState.Minimized Then
             Me.WindowState = FormWindowState.Normal
         End If
@@ -299,20 +295,14 @@ Public Class Form1
     End Sub
 
     Private Sub CreatePair(ByVal DeviceData As String)
-        Dim result As Integer
-        result = VSPE.vspe_createDevice("Pair", DeviceData)
-        If result = False Then ErrorBox("ERROR Creating Port")
+        If VSPE.vspe_createDevice("Pair", DeviceData) = 0 Then ErrorBox("ERROR Creating Port")
     End Sub
 
     Private Sub CreateMapper(ByVal DeviceData As String)
-        Dim result As Integer
-        result = VSPE.vspe_createDevice("Mapper", DeviceData)
-        If result = False Then ErrorBox("ERROR Creating Port")
+        If VSPE.vspe_createDevice("Mapper", DeviceData) = 0 Then ErrorBox("ERROR Creating Port")
     End Sub
     Private Sub CreateConnector(ByVal DeviceData As String)
-        Dim result As Integer
-        result = VSPE.vspe_createDevice("Connector", DeviceData)
-        If result = False Then ErrorBox("ERROR Creating Port")
+        If VSPE.vspe_createDevice("Connector", DeviceData) = 0 Then ErrorBox("ERROR Creating Port")
     End Sub
 
     ''' <summary>
