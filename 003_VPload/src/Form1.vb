@@ -26,9 +26,8 @@ Public Class Form1
     Public vcom(7) As Integer
 
     Public Shared Sub main()
-        Dim TempPort As Object
         Dim sPort As String
-        Dim iBaud As Int32, bInUse As Int32, lastPort As Integer
+        Dim bIsInUse As Int32, Types As Int32, lastPort As Integer
         Dim i As Integer
         ' The x86 folder exists on 64-bit Windows, so this selects the 64-bit key file.
         If IO.Directory.Exists("c:\Program Files (x86)") Then
@@ -62,7 +61,7 @@ Public Class Form1
         sPort = ""
         For i = 0 To (Form1.VSPE.vspe_getDevicesCount() - 1)
             Form1.DeviceId = Form1.VSPE.vspe_getDeviceIdByIdx(i)
-            Form1.VSPE.vspe_getDeviceInfo(Form1.DeviceId, Form1.Name, sPort, iBaud, bInUse)
+            Form1.VSPE.vspe_getDeviceInfo(Form1.DeviceId, Form1.Name, sPort, bIsInUse, Types)
             Select Case Form1.Name
                 Case "Pair"
                     ' Mid is 1-based while IndexOf is 0-based, so a length of IndexOf keeps
@@ -74,8 +73,6 @@ Public Class Form1
                     Form1.vPorts.Add("COM" & Mid(sPort, sPort.IndexOf(";") + 2, sPort.LastIndexOf(";") - sPort.IndexOf(";") - 1))
                 Case "Mapper"
                     Form1.MapperFlag = True
-                Case "Connector"
-                    Form1.Name = Form1.Name
             End Select
         Next
         ' Slots 0 and 7 are never used. A slot left at zero means no device is created for it.
@@ -85,8 +82,7 @@ Public Class Form1
         ' Ports are added in twos, so each odd index holds the fixed number (100-105) and the
         ' entry before it holds its partner port. An empty list skips the loop.
         For lastPort = (Form1.vPorts.Count - 1) To 0 Step -2
-            TempPort = Form1.vPorts(lastPort)
-            Select Case TempPort
+            Select Case Form1.vPorts(lastPort)
                 Case "COM102"
                     ' Starting Mid at position 4 drops "COM", and Val turns the rest into the port
                     ' number.
@@ -154,22 +150,13 @@ Public Class Form1
         End If
     End Sub
     Private Sub CreatePair(ByVal DeviceData As String)
-
-        Dim i As Integer
-        i = VSPE.vspe_createDevice("Pair", DeviceData)
-        If i = 0 Then ErrorBox("ERROR Creating Port")
+        If VSPE.vspe_createDevice("Pair", DeviceData) = 0 Then ErrorBox("ERROR Creating Port")
     End Sub
     Private Sub CreateMapper(ByVal DeviceData As String)
-
-        Dim i As Integer
-        i = VSPE.vspe_createDevice("Mapper", DeviceData)
-        If i = 0 Then ErrorBox("ERROR Creating Port")
+        If VSPE.vspe_createDevice("Mapper", DeviceData) = 0 Then ErrorBox("ERROR Creating Port")
     End Sub
     Private Sub CreateConnector(ByVal DeviceData As String)
-
-        Dim i As Integer
-        i = VSPE.vspe_createDevice("Connector", DeviceData)
-        If i = 0 Then ErrorBox("ERROR Creating Port")
+        If VSPE.vspe_createDevice("Connector", DeviceData) = 0 Then ErrorBox("ERROR Creating Port")
     End Sub
     ''' <summary>
     ''' End stops the whole process, so any failed step halts everything after it, including saving
