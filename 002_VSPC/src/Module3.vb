@@ -51,7 +51,7 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
         GetSMBios()
 
-        Dim x As RegistryKey
+        Dim ModelRegKey As RegistryKey
         ' Any exception from parsing or from the model lookup falls back to "680". This includes
         ' an empty or missing table and a string number past the end of the string set.
         Try
@@ -63,9 +63,9 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
         ' CreateSubKey opens the key if it exists and creates it if not. The model is written even
         ' when parsing failed, so the key always gets a value.
-        x = Registry.CurrentUser.CreateSubKey("software\NORVORA\Model")
-        x.SetValue("model", model)
-        x.Close()
+        ModelRegKey = Registry.CurrentUser.CreateSubKey("software\NORVORA\Model")
+        ModelRegKey.SetValue("model", model)
+        ModelRegKey.Close()
 
     End Sub
     ''' <summary>
@@ -205,19 +205,19 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 sn = smbiosdata(p + 4)
                 If sn <> 0 Then
 
-                    data += "  BIOS Vendor" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  BIOS Vendor" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
                 sn = smbiosdata(p + 5)
 
                 If sn <> 0 Then
 
-                    data += "  BIOS Version" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  BIOS Version" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
 
                 End If
                 sn = smbiosdata(p + 8)
 
                 If sn <> 0 Then
-                    data += "  Release Date" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Release Date" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
                 ' An entry with no strings ends in two zero bytes, and GetString does not advance
                 ' on an empty string. This step moves onto the second zero, so the pointer += 1 at
@@ -237,36 +237,36 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 sn = smbiosdata(p + 4)
                 If sn <> 0 Then
 
-                    data += "  Manufacturer" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Manufacturer" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
                 sn = smbiosdata(p + 5)
 
                 If sn <> 0 Then
-                    data += "  Product Name" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Product Name" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                     ' Kept for gmodel, which tests it for the "j2 ..." product names.
                     SIType1 = sarray(sn)
                 End If
                 sn = smbiosdata(p + 6)
 
                 If sn <> 0 Then
-                    data += "  Version" + tabz(5) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Version" + tabz(5) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
                 sn = smbiosdata(p + 7)
 
                 If sn <> 0 Then
-                    data += "  Serial Number" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Serial Number" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + 25)
 
                 If sn <> 0 And smbiosdata(p + 1) > 25 Then
-                    data += "  SKU Number" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  SKU Number" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + 26)
 
                 If sn <> 0 And smbiosdata(p + 1) > 26 Then
-                    data += "  Family" + tabz(5) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Family" + tabz(5) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 ' Reads the 16 bytes at offset 8 of this entry through p, so p must still hold
@@ -284,36 +284,36 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 sn = smbiosdata(p + 4)
                 If sn <> 0 Then
 
-                    data += "  Manufacturer" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Manufacturer" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
                 sn = smbiosdata(p + 5)
 
                 If sn <> 0 Then
-                    data += "  Product" + tabz(5) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Product" + tabz(5) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                     ' Kept for gmodel's board-name tests.
                     BBIType2 = sarray(sn)
                 End If
                 sn = smbiosdata(p + 6)
 
                 If sn <> 0 Then
-                    data += "  Version" + tabz(5) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Version" + tabz(5) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
                 sn = smbiosdata(p + 7)
 
                 If sn <> 0 Then
-                    data += "  Serial Number" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Serial Number" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + 8)
 
                 If sn <> 0 And smbiosdata(p + 1) > 8 Then
-                    data += "  Asset Tag" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Asset Tag" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + 10)
 
                 If sn <> 0 And smbiosdata(p + 1) > 10 Then
-                    data += "  Location in Chassis" + tabz(3) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Location in Chassis" + tabz(3) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
                 If (smbiosdata(pointer) = 0 And smbiosdata(pointer + 1) = 0) Then
                     pointer += 1
@@ -328,24 +328,24 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 sn = smbiosdata(p + 4)
                 If sn <> 0 Then
 
-                    data += "  Manufacturer" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Manufacturer" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + 6)
 
                 If sn <> 0 Then
-                    data += "  Version" + tabz(5) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Version" + tabz(5) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
                 sn = smbiosdata(p + 7)
 
                 If sn <> 0 Then
-                    data += "  Serial Number" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Serial Number" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + 8)
 
                 If sn <> 0 Then
-                    data += "  Asset Tag" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Asset Tag" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 If (smbiosdata(pointer) = 0 And smbiosdata(pointer + 1) = 0) Then
@@ -360,18 +360,18 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 sn = smbiosdata(p + 4)
                 If sn <> 0 Then
 
-                    data += "  Socket Designation" + tabz(3) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Socket Designation" + tabz(3) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + 7)
 
                 If sn <> 0 Then
-                    data += "  Processor Manufacturer" + tabz(3) + "String" & CType(sn, String) & " -" & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Processor Manufacturer" + tabz(3) + "String" & sn & " -" & """" & sarray(sn) & """" & vbNewLine
                 End If
                 sn = smbiosdata(p + &H10)
 
                 If sn <> 0 Then
-                    data += "  Processor Version" + tabz(4) + "String" & CType(sn, String) & " -" & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Processor Version" + tabz(4) + "String" & sn & " -" & """" & sarray(sn) & """" & vbNewLine
                     ' Kept for gmodel's "atom" test.
                     PIType4 = sarray(sn)
                 End If
@@ -379,19 +379,19 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 sn = smbiosdata(p + &H20)
 
                 If sn <> 0 And smbiosdata(p + 1) > &H20 Then
-                    data += "  Serial Number" + tabz(4) + "String" & CType(sn, String) & " -" & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Serial Number" + tabz(4) + "String" & sn & " -" & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + &H21)
 
                 If sn <> 0 And smbiosdata(p + 1) > &H21 Then
-                    data += "  Asset Tag" + tabz(4) + "String" & CType(sn, String) & " -" & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Asset Tag" + tabz(4) + "String" & sn & " -" & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + &H22)
 
                 If sn <> 0 And smbiosdata(p + 1) > &H22 Then
-                    data += "  Part Number" + tabz(4) + "String" & CType(sn, String) & " -" & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Part Number" + tabz(4) + "String" & sn & " -" & """" & sarray(sn) & """" & vbNewLine
                 End If
                 If (smbiosdata(pointer) = 0 And smbiosdata(pointer + 1) = 0) Then
                     pointer += 1
@@ -530,7 +530,7 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 sn = smbiosdata(p + 21)
                 If sn <> 0 Then
 
-                    data += "  Current Language" + tabz(4) + "String" & CType(sn, String) & " - """ + sarray(sn) & """" & vbNewLine
+                    data += "  Current Language" + tabz(4) + "String" & sn & " - """ + sarray(sn) & """" & vbNewLine
                 End If
                 If (smbiosdata(pointer) = 0 And smbiosdata(pointer + 1) = 0) Then
                     pointer += 1
@@ -572,32 +572,32 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 ' Each field is printed only when its string number equals the fixed value tested.
                 ' The sarray lookup then uses that same number.
                 If smbiosdata(p + &H10) = 1 Then
-                    data += "  Device Locator" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Device Locator" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + &H11)
                 If smbiosdata(p + &H11) = 2 Then
-                    data += "  Bank Locator" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Bank Locator" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + &H17)
                 If smbiosdata(p + &H17) = 3 Then
-                    data += "  Manufacturer" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Manufacturer" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + &H18)
                 If smbiosdata(p + &H18) = 4 Then
-                    data += "  Serial Number" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Serial Number" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + &H19)
                 If smbiosdata(p + &H19) = 5 Then
-                    data += "  Asset Tag" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Asset Tag" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 sn = smbiosdata(p + &H1A)
                 If smbiosdata(p + &H1A) = 6 Then
-                    data += "  Part Number" + tabz(4) + "String" & CType(sn, String) & " - " & """" & sarray(sn) & """" & vbNewLine
+                    data += "  Part Number" + tabz(4) + "String" & sn & " - " & """" & sarray(sn) & """" & vbNewLine
                 End If
 
                 If (smbiosdata(pointer) = 0 And smbiosdata(pointer + 1) = 0) Then
@@ -702,9 +702,9 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
                 ' Each value is two little-endian bytes scaled by 1/1000. For example, bytes E8 03
                 ' give 1000, printed as 1.000.
-                si = CDbl(smbiosdata(p + 8) + (smbiosdata(p + 9) * 256)) / 1000
-                acc = CDbl(smbiosdata(p + 6) + (smbiosdata(p + 7) * 256)) / 1000
-                acc1 = CDbl(smbiosdata(p + 20) + (smbiosdata(p + 21) * 256)) / 1000
+                si = (smbiosdata(p + 8) + (smbiosdata(p + 9) * 256)) / 1000
+                acc = (smbiosdata(p + 6) + (smbiosdata(p + 7) * 256)) / 1000
+                acc1 = (smbiosdata(p + 20) + (smbiosdata(p + 21) * 256)) / 1000
 
 
                 ' Four items per probe, always in this order: handle, the value from offsets 8-9,
@@ -1021,9 +1021,7 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
     ''' Only bit 0 of y is tested, so 2 gives "No" and 3 gives "Yes".
     ''' </summary>
     Private Function IsBitOn(ByVal y) As String
-        Dim z, i As Integer
-        z = 1
-        y = y And z
+        y = y And 1
         If y = 0 Then
             IsBitOn = " - 0 (No)" & vbNewLine
         Else
@@ -1047,7 +1045,6 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
     Private Sub GetSarray()
         Dim s As String
 
-        s = ""
         sarray.Clear()
 
         sarray.Add("Place Holder")
@@ -1068,7 +1065,7 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
         While smbiosdata(pointer) <> 0
 
-            GetString += Chr(CInt(smbiosdata(pointer)))
+            GetString += Chr(smbiosdata(pointer))
 
 
             pointer += 1
@@ -1100,7 +1097,6 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
     Private Function FormUUID(ByVal value)
         Dim h As String
 
-        h = ""
         h = Hex(value)
         If (value < 16) Then
             h = "0" & h
@@ -1161,15 +1157,15 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
         hexline = ""
         carray = ""
         For i = pointer To k1
-            If Int(smbiosdata(i)) < 16 Then
-                hexline += "0" & Hex(Int(smbiosdata(i))) & " "
+            If smbiosdata(i) < 16 Then
+                hexline += "0" & Hex(smbiosdata(i)) & " "
             Else
-                hexline += Hex(Int(smbiosdata(i))) & " "
+                hexline += Hex(smbiosdata(i)) & " "
             End If
-            If Int(smbiosdata(i)) < 32 Or Int(smbiosdata(i)) > 127 Then
+            If smbiosdata(i) < 32 Or smbiosdata(i) > 127 Then
                 carray += "."
             Else
-                carray += CStr(Chr(smbiosdata(i)))
+                carray += Chr(smbiosdata(i))
             End If
             c += 1
             If c = 16 Then
