@@ -687,7 +687,7 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
             Case 26
                 Dim Sres As String
-                Dim si, acc, acc1 As Double
+                Dim minimum, maximum, volts As Double
                 data += "[Voltage Probe] (Type 26)" & vbNewLine
                 GetRaw()
 
@@ -702,18 +702,18 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
                 ' Each value is two little-endian bytes scaled by 1/1000. For example, bytes E8 03
                 ' give 1000, printed as 1.000.
-                si = (smbiosdata(p + 8) + (smbiosdata(p + 9) * 256)) / 1000
-                acc = (smbiosdata(p + 6) + (smbiosdata(p + 7) * 256)) / 1000
-                acc1 = (smbiosdata(p + 20) + (smbiosdata(p + 21) * 256)) / 1000
+                minimum = (smbiosdata(p + 8) + (smbiosdata(p + 9) * 256)) / 1000
+                maximum = (smbiosdata(p + 6) + (smbiosdata(p + 7) * 256)) / 1000
+                volts = (smbiosdata(p + 20) + (smbiosdata(p + 21) * 256)) / 1000
 
 
                 ' Four items per probe, always in this order: handle, the value from offsets 8-9,
                 ' the value from offsets 6-7, and the value from offsets 20-21. Readers of Type26
                 ' rely on this stride of 4. Only the low byte of the handle is stored.
                 Type26.Add(smbiosdata(p + 2))
-                Type26.Add(si)
-                Type26.Add(acc)
-                Type26.Add(acc1)
+                Type26.Add(minimum)
+                Type26.Add(maximum)
+                Type26.Add(volts)
 
                 data += tabz(5) + "Handle = " & smbiosdata(p + 2) & vbNewLine
                 ' data1 holds a shorter summary. Nothing here clears it, so it grows with each
@@ -721,12 +721,12 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 data1 += " Handle = " & smbiosdata(p + 2) & vbNewLine
 
 
-                data += tabz(5) + "Minimum Value = " + si.ToString("0.000") & vbNewLine
-                data1 += " Minimum Value = " + si.ToString("0.000") & vbNewLine
+                data += tabz(5) + "Minimum Value = " + minimum.ToString("0.000") & vbNewLine
+                data1 += " Minimum Value = " + minimum.ToString("0.000") & vbNewLine
 
-                data += tabz(5) + "Maxium Value = " + acc.ToString("0.000") & vbNewLine
+                data += tabz(5) + "Maxium Value = " + maximum.ToString("0.000") & vbNewLine
 
-                data1 += " Maxium Value = " + acc.ToString("0.000") & vbNewLine
+                data1 += " Maxium Value = " + maximum.ToString("0.000") & vbNewLine
 
                 data += tabz(5) + "Resolution = " + CStr(smbiosdata(p + 10) + (smbiosdata(p + 11) * 256)) & vbNewLine
 
@@ -734,9 +734,9 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
                 data += tabz(5) + "Accuracy = " + CStr(smbiosdata(p + 14) + (smbiosdata(p + 15) * 256)) & vbNewLine
 
-                data += tabz(5) + "Volts = " + acc1.ToString("0.000") & vbNewLine
+                data += tabz(5) + "Volts = " + volts.ToString("0.000") & vbNewLine
 
-                data1 += " Volts = " + acc1.ToString("0.000") & vbNewLine
+                data1 += " Volts = " + volts.ToString("0.000") & vbNewLine
 
                 data += vbNewLine
 
@@ -744,13 +744,13 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
             Case 27
                 Dim Sres As String
-                Dim ed, rr As Double
+                Dim location, rpm As Double
                 data += "[Cooling Device] (Type 27)" & vbNewLine
                 GetRaw()
                 pointer = pointer + smbiosdata(pointer + 1)
                 ' Only the low four bits are kept.
-                ed = smbiosdata(p + 6) And 15
-                data += tabz(5) + "Location = " + CStr(ed) & vbNewLine
+                location = smbiosdata(p + 6) And 15
+                data += tabz(5) + "Location = " + CStr(location) & vbNewLine
 
                 If smbiosdata(p + 14) = 1 Then
                     Sres = GetString()
@@ -763,10 +763,10 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
                 ' formatted area is longer than 12. Type27 gets a (handle, RPM) pair only in that
                 ' case.
                 If smbiosdata(p + 1) > 12 Then
-                    rr = smbiosdata(p + 12) + (smbiosdata(p + 13) * 256)
-                    data += tabz(5) + "RPM = " + CStr(rr) & vbNewLine
+                    rpm = smbiosdata(p + 12) + (smbiosdata(p + 13) * 256)
+                    data += tabz(5) + "RPM = " + CStr(rpm) & vbNewLine
                     Type27.Add(smbiosdata(p + 2))
-                    Type27.Add(rr)
+                    Type27.Add(rpm)
 
                 End If
                 data += vbNewLine
@@ -777,7 +777,7 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
 
             Case 28
-                Dim rng, sen, acc, acc1 As Decimal
+                Dim location, minimum, maximum, degrees As Decimal
                 Dim str As String
                 data += "[Temperature Probe] (Type 28)" & vbNewLine
                 GetRaw()
@@ -786,8 +786,8 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
                     data += "  Description" + tabz(4) + "String1 - """ + GetString() & """" & vbNewLine
                 End If
-                rng = smbiosdata(p + 5) And 15
-                data += tabz(5) + "Location = " + CStr(rng) & vbNewLine
+                location = smbiosdata(p + 5) And 15
+                data += tabz(5) + "Location = " + CStr(location) & vbNewLine
                 ' Four items per probe in this order: handle, the value from offsets 8-9, the
                 ' value from offsets 6-7, and the value from offsets 20-21. Readers of Type28 rely
                 ' on this stride of 4.
@@ -796,14 +796,14 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
                 ' Two little-endian bytes scaled by 1/10. For example, bytes 2C 01 give 300,
                 ' printed as 30.0.
-                sen = CDec(smbiosdata(p + 8) + (smbiosdata(p + 9) * 256)) / 10
-                str = sen.ToString("0.0")
-                Type28.Add(sen)
+                minimum = CDec(smbiosdata(p + 8) + (smbiosdata(p + 9) * 256)) / 10
+                str = minimum.ToString("0.0")
+                Type28.Add(minimum)
 
                 data += tabz(5) + "Minimum Value = " + str & vbNewLine
-                acc = CDec(smbiosdata(p + 6) + (smbiosdata(p + 7) * 256)) / 10
-                str = acc.ToString("0.0")
-                Type28.Add(acc)
+                maximum = CDec(smbiosdata(p + 6) + (smbiosdata(p + 7) * 256)) / 10
+                str = maximum.ToString("0.0")
+                Type28.Add(maximum)
                 data += tabz(5) + "Maxium Value = " + str & vbNewLine
 
                 data += tabz(5) + "Resolution = " + CStr(smbiosdata(p + 10) + (smbiosdata(p + 11) * 256)) & vbNewLine
@@ -812,9 +812,9 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
                 data += tabz(5) + "Accuracy = " + CStr(smbiosdata(p + 14) + (smbiosdata(p + 15) * 256)) & vbNewLine
 
-                acc1 = CDec(smbiosdata(p + 20) + (smbiosdata(p + 21) * 256)) / 10
-                str = acc1.ToString("0.0")
-                Type28.Add(acc1)
+                degrees = CDec(smbiosdata(p + 20) + (smbiosdata(p + 21) * 256)) / 10
+                str = degrees.ToString("0.0")
+                Type28.Add(degrees)
                 data += tabz(5) + "Degrees C = " + str & vbNewLine
 
                 data += vbNewLine
@@ -1079,15 +1079,14 @@ Public Sub Outp(ByVal PortAddress As Integer, ByVal Value As Integer)
 
     End Function
     ''' <summary>
-    ''' The bytes are printed in stored order as 32 hex digits with no separators. The local p
-    ''' shadows the module field, so the module field is named in full.
+    ''' The bytes are printed in stored order as 32 hex digits with no separators.
     ''' </summary>
     Private Function GetUUID() As String
-        Dim p As Integer
+        Dim first As Integer
         GetUUID = ""
-        p = Module3.p + 8
+        first = p + 8
         For i = 0 To 15
-            GetUUID += FormUUID(smbiosdata(p + i))
+            GetUUID += FormUUID(smbiosdata(first + i))
         Next
     End Function
 
