@@ -117,6 +117,16 @@ Module Runner
         Return ids.Count > 0
     End Function
 
+    ''' <summary>True when the Virtual Cash Drawer that a save started maps the port space within a few
+    ''' seconds, as its first sensor poll does, and still has it mapped a second later.</summary>
+    Function DrawerPolls() As Boolean
+        Dim ports As String = Environment.GetEnvironmentVariable("INPOUT32_PORTS")
+        Dim mapped As Func(Of Boolean) = Function() ProcessesOf("NORVORA Virtual Cash Drawer.exe").Any(Function(id) File.ReadAllText("/proc/" & id & "/maps").Contains(ports))
+        If Not Poll(mapped, 5) Then Return False
+        Thread.Sleep(1000)
+        Return mapped()
+    End Function
+
     Function Run(ByVal program As String, ByVal arguments As String, ByVal folder As String) As Process
         Dim start As New ProcessStartInfo(program, arguments)
         start.UseShellExecute = False

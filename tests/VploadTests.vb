@@ -12,12 +12,14 @@ Module VploadTests
     End Sub
 
     Public Sub SaveItSharesTheReaderPortAndStartsBothPrograms()
+        SetValue("software\NORVORA\Model", "model", "680")
         SaveIt(5, 6, 0, 0, 8, 8)
         Dim helperStarted As Boolean = StopStarted("NORVORA Serial MSR-iButton.exe")
-        Dim drawerStarted As Boolean = StopStarted("NORVORA Virtual Cash Drawer.exe")
+        Dim drawerPolled As Boolean = DrawerPolls()
+        StopStarted("NORVORA Virtual Cash Drawer.exe")
         Equal("Pair 5;102;0|Pair 6;103;0|Connector 105;0|Pair 8;104;0|Mapper 105;104", VspcTests.SavedDevices(), "devices")
         Check(helperStarted, "the MSR-iButton helper started")
-        Check(drawerStarted, "the Virtual Cash Drawer started")
+        Check(drawerPolled, "the Virtual Cash Drawer started and still polls the drawer sensors")
     End Sub
 
     Public Sub SaveItPairsSeparateReaderPortsAndStartsNoDrawer()

@@ -110,13 +110,15 @@ Module VspcTests
         Dim start As New ProcessStartInfo("mono", """" & Bin & "Tests.exe"" save-vspc")
         start.UseShellExecute = False
         start.EnvironmentVariables("INPOUT32_LOG") = "/dev/null"
+        SetValue("software\NORVORA\Model", "model", "680")
         Dim ended As Integer
         Using child As Process = Process.Start(start)
             child.WaitForExit()
             ended = child.ExitCode
         End Using
         Dim helperStarted As Boolean = StopStarted("NORVORA Serial MSR-iButton.exe")
-        Dim drawerStarted As Boolean = StopStarted("NORVORA Virtual Cash Drawer.exe")
+        Dim drawerPolled As Boolean = DrawerPolls()
+        StopStarted("NORVORA Virtual Cash Drawer.exe")
         Equal(0, ended, "saveit's End")
         Equal("Pair 5;102;0|Pair 6;103;0|Connector 105;0|Pair 8;104;0|Mapper 105;104", SavedDevices(), "devices")
         Equal(3, GetValue(CashDrawerKey, "pulsewidth"), "pulse width")
@@ -124,7 +126,7 @@ Module VspcTests
         Dim reader As New VSPC.Form1
         Equal("|,;,^%?,[,],LIFT", String.Join(",", {"Track Separator", "MSR Preamble", "MSR Postamble", "iButton Preamble", "iButton Postamble", "iButton Liftoff"}.Select(Function(name) reader.readit(name))), "reader strings")
         Check(helperStarted, "the MSR-iButton helper started")
-        Check(drawerStarted, "the Virtual Cash Drawer started")
+        Check(drawerPolled, "the Virtual Cash Drawer started and still polls the drawer sensors")
     End Sub
 
     Friend Sub SaveSettingsInChild()
